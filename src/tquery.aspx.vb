@@ -43,7 +43,7 @@ Public Class tquery
         '
         'conn
         '
-        Me.conn.ConnectionString = "data source=dbserver.example; initial catalog=E_science; user id=sa; password=YOUR_PASSWORD"
+        Me.conn.ConnectionString = ConfigurationManager.ConnectionStrings("E_science").ConnectionString
         '
         'datadapter2
         '
@@ -113,7 +113,7 @@ Public Class tquery
 
     End Sub
 
-    Private Sub DataGrid1_DeleteCommand(ByVal source As Object, ByVal e As System.Web.UI.WebControls.DataGridCommandEventArgs)
+    Private Sub DataGrid1_DeleteCommand(ByVal source As Object, ByVal e As System.Web.UI.WebControls.DataGridCommandEventArgs) Handles DataGrid1.DeleteCommand
         Try
             ' Deletes by the key of the clicked grid row, not by the row's position in the list.
             delcom.Parameters("@tno").Value = DataGrid1.DataKeys.Item(e.Item.ItemIndex)

@@ -43,7 +43,7 @@ Public Class tupdate
         Dim par3 As SqlClient.SqlParameter
         Dim par4 As SqlClient.SqlParameter
         Try
-            ad = New SqlClient.SqlConnection("data source= dbhost.example;initial catalog=E_science ;user id=sa;password=<password>")
+            ad = New SqlClient.SqlConnection(ConfigurationManager.ConnectionStrings("E_science").ConnectionString)
             cmd = New SqlClient.SqlCommand("up_teachermail", ad)
             cmd.CommandType = CommandType.StoredProcedure
             par3 = New SqlClient.SqlParameter("@tno", SqlDbType.Int, 20)

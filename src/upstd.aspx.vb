@@ -18,9 +18,10 @@ Public Class upstd
     Private Sub ImageButton1_Click(ByVal sender As System.Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles ImageButton1.Click
         Dim ad As SqlClient.SqlConnection
         Dim cmd As SqlClient.SqlCommand
-        ad = New SqlClient.SqlConnection("data source= dbhost.example;initial catalog=E_science ;user id=sa;password=<password>")
+        ad = New SqlClient.SqlConnection(ConfigurationManager.ConnectionStrings("E_science").ConnectionString)
         cmd = New SqlClient.SqlCommand("check_pass_std", ad)
         cmd.CommandType = CommandType.StoredProcedure
+        cmd.Parameters.Add("@user", SqlDbType.Int).Value = Session("stno")
         ad.Open()
         dr = cmd.ExecuteReader
         While dr.Read()
@@ -48,7 +49,7 @@ Public Class upstd
         Dim par4 As SqlClient.SqlParameter
 
         Try
-            ad = New SqlClient.SqlConnection("data source= dbhost.example;initial catalog=E_science ;user id=sa;password=<password>")
+            ad = New SqlClient.SqlConnection(ConfigurationManager.ConnectionStrings("E_science").ConnectionString)
             cmd = New SqlClient.SqlCommand("updatepass_std", ad)
             cmd.CommandType = CommandType.StoredProcedure
             par3 = New SqlClient.SqlParameter("@user", SqlDbType.Int, 20)
