@@ -7,6 +7,7 @@ cd "$(dirname "$0")"
 dotnet build src -nologo -v q
 dotnet build stubs -nologo -v q
 mkdir -p run
+pids=
 trap 'kill $pids 2>/dev/null; wait' EXIT
 dotnet stubs/bin/Debug/net10.0/SqlServerStandIn.dll src/App_Data/E_science.sql & pids=$!
 fastcgi-mono-server4 /applications=/:"$PWD/src/" /socket=tcp:127.0.0.1:9000 & pids="$pids $!"
