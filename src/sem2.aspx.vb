@@ -46,7 +46,9 @@ Public Class sem2
             If (Page.IsPostBack) Then
                 ' Only postbacks are counted, not the first request for the page. A missing
                 ' counter is treated as zero, so the first postback stores 1.
+                Application.Lock()
                 Application("counter") += 1
+                Application.UnLock()
             End If
             ' A missing session key also counts as empty here, so it redirects too.
             If (Session.Item("username") = "") Then

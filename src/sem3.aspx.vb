@@ -44,7 +44,9 @@ Public Class sem3
         Try
             ' Only postbacks add to the site-wide counter. A missing counter is treated as zero.
             If (Page.IsPostBack) Then
+                Application.Lock()
                 Application("counter") += 1
+                Application.UnLock()
             End If
             ' A missing session key also counts as empty, so it redirects too.
             If (Session.Item("username") = "") Then

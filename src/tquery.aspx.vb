@@ -87,7 +87,9 @@ Public Class tquery
         Try
             If Page.IsPostBack = True Then
                 ' Shared by all sessions; it counts every postback to this page.
+                Application.Lock()
                 Application.Item("counter") += 1
+                Application.UnLock()
             End If
             ' A missing session value counts as "" here, so it also redirects. The redirect ends
             ' the request, and the grid below is never filled.
@@ -106,6 +108,7 @@ Public Class tquery
             DataGrid1.DataBind()
             conn.Close()
         Catch ex As Exception
+            conn.Close()
         End Try
     End Sub
 
@@ -121,6 +124,7 @@ Public Class tquery
             delcom.ExecuteNonQuery()
             conn.Close()
         Catch ex As Exception
+            conn.Close()
         End Try
     End Sub
 
@@ -139,6 +143,7 @@ Public Class tquery
             conn.Close()
             TextBox1.Text = ""
         Catch ex As Exception
+            conn.Close()
         End Try
     End Sub
 

@@ -29,7 +29,9 @@ Public Class tupdate
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If Page.IsPostBack Then
+            Application.Lock()
             Application("counter") += 1
+            Application.UnLock()
         End If
         Label7.Text = "مرحبا بك يا    " & Session("username_teach")
         If Session("username_teach") = "" Then Response.Redirect("tlogin.aspx")
@@ -38,7 +40,8 @@ Public Class tupdate
     End Sub
 
     Private Sub ImageButton1_Click(ByVal sender As System.Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles ImageButton1.Click
-        Dim ad As SqlClient.SqlConnection
+        If Not Page.IsValid Then Exit Sub
+        Dim ad As SqlClient.SqlConnection = Nothing
         Dim cmd As SqlClient.SqlCommand
         Dim par3 As SqlClient.SqlParameter
         Dim par4 As SqlClient.SqlParameter
@@ -47,7 +50,7 @@ Public Class tupdate
             cmd = New SqlClient.SqlCommand("up_teachermail", ad)
             cmd.CommandType = CommandType.StoredProcedure
             par3 = New SqlClient.SqlParameter("@tno", SqlDbType.Int, 20)
-            par4 = New SqlClient.SqlParameter("@mail", SqlDbType.VarChar, 20)
+            par4 = New SqlClient.SqlParameter("@mail", SqlDbType.VarChar, 254)
             par3.Direction = ParameterDirection.Input
             par4.Direction = ParameterDirection.Input
             cmd.Parameters.Add(par3)
@@ -59,6 +62,7 @@ Public Class tupdate
             ad.Close()
             Label6.Text = "تم تعديل البريد الالكتروني الخاصة بك"
         Catch ex As Exception
+            If ad IsNot Nothing Then ad.Close()
         End Try
     End Sub
 

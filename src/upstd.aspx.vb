@@ -16,6 +16,7 @@ Public Class upstd
 
 
     Private Sub ImageButton1_Click(ByVal sender As System.Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles ImageButton1.Click
+        If Not Page.IsValid Then Exit Sub
         Dim ad As SqlClient.SqlConnection
         Dim cmd As SqlClient.SqlCommand
         ad = New SqlClient.SqlConnection(ConfigurationManager.ConnectionStrings("E_science").ConnectionString)
@@ -43,7 +44,7 @@ Public Class upstd
 
     End Sub
     Public Sub update_pass()
-        Dim ad As SqlClient.SqlConnection
+        Dim ad As SqlClient.SqlConnection = Nothing
         Dim cmd As SqlClient.SqlCommand
         Dim par3 As SqlClient.SqlParameter
         Dim par4 As SqlClient.SqlParameter
@@ -65,6 +66,7 @@ Public Class upstd
             ad.Close()
             Label5.Text = "تم تعديل كلمة المرور الخاصة بك بنجاح"
         Catch ex As Exception
+            If ad IsNot Nothing Then ad.Close()
         End Try
     End Sub
 

@@ -97,9 +97,11 @@ Public Class SiteTests
         Dim user = Browser.SignedIn("tupdate.aspx")
         Assert.Equal("1", user.Shown("Label1"))
         Assert.Equal("Ahmad", user.Shown("Label2"))
-        user.Click("ImageButton1", "TextBox1", "ahmad@mail.sa")
+        user.Click("ImageButton1", "TextBox1", "")
+        Assert.Equal("", user.Shown("Label6"))
+        user.Click("ImageButton1", "TextBox1", "ahmad.saleh@teachers.school.sa")
         Assert.Equal("تم تعديل البريد الالكتروني الخاصة بك", user.Shown("Label6"))
-        Assert.Matches("<td>1</td>(<td>[^<]*</td>){2}<td>ahmad@mail.sa</td>", Browser.SignedIn("tquery.aspx").Html)
+        Assert.Matches("<td>1</td>(<td>[^<]*</td>){2}<td>ahmad.saleh@teachers.school.sa</td>", Browser.SignedIn("tquery.aspx").Html)
     End Sub
 
     <Fact>
@@ -108,6 +110,16 @@ Public Class SiteTests
         user.Click("ImageButton1", "TextBox1", "sara1", "TextBox2", "sara22", "TextBox3", "sara22")
         Assert.Equal(PasswordChanged, user.Shown("Label5"))
         user.Click("ImageButton1", "TextBox1", "sara22", "TextBox2", "sara1", "TextBox3", "sara1")
+        Assert.Equal(PasswordChanged, user.Shown("Label5"))
+    End Sub
+
+    ' The confirmation differs from the new password, so the password stays as it was.
+    <Fact>
+    Public Sub UpstdRefusesAConfirmationThatDiffersAndChangesNothing()
+        Dim user = Browser.SignedIn("upstd.aspx")
+        user.Click("ImageButton1", "TextBox1", "sara1", "TextBox2", "sara22", "TextBox3", "sara23")
+        Assert.Equal("", user.Shown("Label5"))
+        user.Click("ImageButton1", "TextBox1", "sara1", "TextBox2", "sara1", "TextBox3", "sara1")
         Assert.Equal(PasswordChanged, user.Shown("Label5"))
     End Sub
 

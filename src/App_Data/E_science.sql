@@ -1,10 +1,10 @@
 -- The E_science database: the tables and procedures that the pages use, with seed rows.
 create table cities (cityno int primary key, cityname nvarchar(30));
-create table teacher (tno int primary key, fname nvarchar(20), lname nvarchar(20), email varchar(20),
+create table teacher (tno int primary key, fname nvarchar(20), lname nvarchar(20), email varchar(254),
     gender nvarchar(10), cityno int references cities (cityno));
 create table student (stno int primary key, stname nvarchar(30), password varchar(20));
 GO
-create procedure up_teachermail @tno int, @mail varchar(20) as
+create procedure up_teachermail @tno int, @mail varchar(254) as
 update teacher set email = @mail where tno = @tno;
 GO
 create procedure check_pass_std @user int as
